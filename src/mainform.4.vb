@@ -96,7 +96,7 @@ Partial Public Class mainform
         Dim orderfilename As String
         ' The name depends only on the prefix and the record number, so re-running for the same
         ' record replaces the file.
-        orderfilename = NetPath & "XML\" & "ORA-" + IvTopRec0.IPre0 + Trim(IvTopRec0.recordnum0) & ".XML"
+        orderfilename = NetPath & "XML/" & "ORA-" + IvTopRec0.IPre0 + Trim(IvTopRec0.recordnum0) & ".XML"
 
         Dim sw3 As StreamWriter
         ' The path is opened for writing and any earlier file of the same name is overwritten. If

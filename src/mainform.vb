@@ -5,7 +5,7 @@ Partial Public Class mainform
     Dim printCond As Integer
 
     'get path to folder where files will be supplied
-    Public filefolder As String = "XML-In\"
+    Public filefolder As String = "XML-In/"
 
     ''' <summary>
     ''' InitializeComponent must run first, before any control or handler is used.

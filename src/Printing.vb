@@ -1,0 +1,89 @@
+' Drawing on a printed page in the font, colour and pen last set; every position is moved by
+' alinex, aliney as PrintImage moves it.
+Public Module Printing
+
+    Public PFontName As String = "Times New Roman"
+    Public PFontSize As Single = 10
+    Public PFontBold, PFontItalic, PFontUnderline As Boolean
+    Public PForeColor As Color = Color.Black
+    Public PFillColor As Color = Color.White
+    Public PDrawWidth As Single = 1
+    Public alinex, aliney As Single
+
+    Private Function PFont() As Font
+        Dim style As FontStyle = FontStyle.Regular
+        If PFontBold Then style = style Or FontStyle.Bold
+        If PFontItalic Then style = style Or FontStyle.Italic
+        If PFontUnderline Then style = style Or FontStyle.Underline
+        Return New Font(PFontName, PFontSize, style)
+    End Function
+
+    Public Function TextWidth(ByVal e As PrintPageEventArgs, ByVal text As String) As Single
+        Return e.Graphics.MeasureString(text, PFont()).Width
+    End Function
+
+    ' Starts the text at x, or with leftAligned False ends it at x.
+    Public Sub PrintText(ByVal e As PrintPageEventArgs, ByVal text As String, ByVal x As Single, ByVal y As Single, Optional ByVal leftAligned As Boolean = True)
+        If Not leftAligned Then x = x - TextWidth(e, text)
+        e.Graphics.DrawString(text, PFont(), New SolidBrush(PForeColor), x + alinex, y + aliney)
+    End Sub
+
+    Public Sub PrintLine(ByVal e As PrintPageEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
+        e.Graphics.DrawLine(New Pen(PForeColor, PDrawWidth), x1 + alinex, y1 + aliney, x2 + alinex, y2 + aliney)
+    End Sub
+
+    Public Sub PrintdotLine(ByVal e As PrintPageEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
+        Dim dotpen As New Pen(PForeColor, PDrawWidth)
+        dotpen.DashStyle = Drawing2D.DashStyle.Dot
+        e.Graphics.DrawLine(dotpen, x1 + alinex, y1 + aliney, x2 + alinex, y2 + aliney)
+    End Sub
+
+    ' A filled box when fill is not 0, in PFillColor; corners rounded by the radius corner.
+    Public Sub PrintRectangle(ByVal e As PrintPageEventArgs, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, ByVal fill As Integer, ByVal corner As Single)
+        Dim box As New Drawing2D.GraphicsPath
+        x = x + alinex
+        y = y + aliney
+        If corner > 0 Then
+            box.AddArc(x, y, corner * 2, corner * 2, 180, 90)
+            box.AddArc(x + w - corner * 2, y, corner * 2, corner * 2, 270, 90)
+            box.AddArc(x + w - corner * 2, y + h - corner * 2, corner * 2, corner * 2, 0, 90)
+            box.AddArc(x, y + h - corner * 2, corner * 2, corner * 2, 90, 90)
+            box.CloseFigure()
+        Else
+            box.AddRectangle(New RectangleF(x, y, w, h))
+        End If
+        If fill <> 0 Then e.Graphics.FillPath(New SolidBrush(PFillColor), box)
+        e.Graphics.DrawPath(New Pen(PForeColor, PDrawWidth), box)
+    End Sub
+
+    ' Prints text wrapped to width from left, at most maxlines lines of lineHeight, and moves top
+    ' down past them. Lines after the first start at nextLeft when it is not 0, with the same
+    ' right edge.
+    Public Sub TextLongprint(ByVal e As PrintPageEventArgs, ByVal text As String, ByVal width As Single, ByVal left As Single, ByRef top As Integer, ByVal maxlines As Integer, ByVal lineHeight As Integer, ByVal nextLeft As Single)
+        Dim paragraph, word, textline As String
+        Dim lines As Integer = 0
+        For Each paragraph In Split(Replace(text, vbCrLf, vbLf), vbLf)
+            textline = ""
+            For Each word In Split(paragraph, " ")
+                If textline <> "" And TextWidth(e, textline & " " & word) > width Then
+                    PrintText(e, textline, left, top)
+                    top = top + lineHeight
+                    lines = lines + 1
+                    If lines = maxlines Then Exit Sub
+                    If nextLeft <> 0 Then width = width - (nextLeft - left) : left = nextLeft : nextLeft = 0
+                    textline = word
+                ElseIf textline = "" Then
+                    textline = word
+                Else
+                    textline = textline & " " & word
+                End If
+            Next
+            PrintText(e, textline, left, top)
+            top = top + lineHeight
+            lines = lines + 1
+            If lines = maxlines Then Exit Sub
+            If nextLeft <> 0 Then width = width - (nextLeft - left) : left = nextLeft : nextLeft = 0
+        Next
+    End Sub
+
+End Module
