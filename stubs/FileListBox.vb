@@ -41,8 +41,11 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
                 Next
             End If
             names.Sort(StringComparer.OrdinalIgnoreCase)
-            Items.Clear()
-            Items.AddRange(names.ToArray())
+            ' The window repaints through Refresh too: an unchanged list keeps its selection.
+            If Not names.SequenceEqual(Items.Cast(Of String)()) Then
+                Items.Clear()
+                Items.AddRange(names.ToArray())
+            End If
             MyBase.Refresh()
         End Sub
 
