@@ -18,22 +18,35 @@ Public Module Printing
         Return New Font(PFontName, PFontSize, style)
     End Function
 
+    ' A page is drawn in points scaled to hundredths of an inch: a printer page's own units, and
+    ' the only ones in which the PDF printer here puts text where it puts lines.
+    Private Sub PageUnits(ByVal e As PrintPageEventArgs)
+        If e.Graphics.PageUnit <> GraphicsUnit.Point Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            e.Graphics.ScaleTransform(0.72, 0.72)
+        End If
+    End Sub
+
     Public Function TextWidth(ByVal e As PrintPageEventArgs, ByVal text As String) As Single
+        PageUnits(e)
         Return e.Graphics.MeasureString(text, PFont()).Width
     End Function
 
     ' Starts the text at x, or with leftAligned False ends it at x.
     Public Sub PrintText(ByVal e As PrintPageEventArgs, ByVal text As String, ByVal x As Single, ByVal y As Single, Optional ByVal leftAligned As Boolean = True)
+        PageUnits(e)
         If Not leftAligned Then x = x - TextWidth(e, text)
         e.Graphics.DrawString(text, PFont(), New SolidBrush(PForeColor), x + alinex, y + aliney)
     End Sub
 
     Public Sub PrintLine(ByVal e As PrintPageEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
+        PageUnits(e)
         e.Graphics.DrawLine(New Pen(PForeColor, PDrawWidth), x1 + alinex, y1 + aliney, x2 + alinex, y2 + aliney)
     End Sub
 
     Public Sub PrintdotLine(ByVal e As PrintPageEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
         Dim dotpen As New Pen(PForeColor, PDrawWidth)
+        PageUnits(e)
         dotpen.DashStyle = Drawing2D.DashStyle.Dot
         e.Graphics.DrawLine(dotpen, x1 + alinex, y1 + aliney, x2 + alinex, y2 + aliney)
     End Sub
@@ -41,6 +54,7 @@ Public Module Printing
     ' A filled box when fill is not 0, in PFillColor; corners rounded by the radius corner.
     Public Sub PrintRectangle(ByVal e As PrintPageEventArgs, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, ByVal fill As Integer, ByVal corner As Single)
         Dim box As New Drawing2D.GraphicsPath
+        PageUnits(e)
         x = x + alinex
         y = y + aliney
         If corner > 0 Then
