@@ -472,6 +472,7 @@ L0:
 
         PFontBold = False
         PFontItalic = False
+        pageNum = 0
         Exit Sub
 
 
