@@ -18,35 +18,27 @@ Public Module Printing
         Return New Font(PFontName, PFontSize, style)
     End Function
 
-    ' A page is drawn in points scaled to hundredths of an inch: a printer page's own units, and
-    ' the only ones in which the PDF printer here puts text where it puts lines.
-    Private Sub PageUnits(ByVal e As PrintPageEventArgs)
-        If e.Graphics.PageUnit <> GraphicsUnit.Point Then
-            e.Graphics.PageUnit = GraphicsUnit.Point
-            e.Graphics.ScaleTransform(0.72, 0.72)
-        End If
-    End Sub
-
     Public Function TextWidth(ByVal e As PrintPageEventArgs, ByVal text As String) As Single
-        PageUnits(e)
         Return e.Graphics.MeasureString(text, PFont()).Width
     End Function
 
-    ' Starts the text at x, or with leftAligned False ends it at x.
+    ' Starts the text at x, or with leftAligned False ends it at x. The text is drawn as outlines,
+    ' which keep to the page's hundredths of an inch as lines do on every page: libgdiplus would
+    ' place a plain DrawString on a printer's page in points.
     Public Sub PrintText(ByVal e As PrintPageEventArgs, ByVal text As String, ByVal x As Single, ByVal y As Single, Optional ByVal leftAligned As Boolean = True)
-        PageUnits(e)
+        Dim textfont As Font = PFont()
+        Dim textpath As New Drawing2D.GraphicsPath
         If Not leftAligned Then x = x - TextWidth(e, text)
-        e.Graphics.DrawString(text, PFont(), New SolidBrush(PForeColor), x + alinex, y + aliney)
+        textpath.AddString(text, textfont.FontFamily, textfont.Style, textfont.SizeInPoints * 100 / 72, New PointF(x + alinex, y + aliney), StringFormat.GenericDefault)
+        e.Graphics.FillPath(New SolidBrush(PForeColor), textpath)
     End Sub
 
     Public Sub PrintLine(ByVal e As PrintPageEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
-        PageUnits(e)
         e.Graphics.DrawLine(New Pen(PForeColor, PDrawWidth), x1 + alinex, y1 + aliney, x2 + alinex, y2 + aliney)
     End Sub
 
     Public Sub PrintdotLine(ByVal e As PrintPageEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
         Dim dotpen As New Pen(PForeColor, PDrawWidth)
-        PageUnits(e)
         dotpen.DashStyle = Drawing2D.DashStyle.Dot
         e.Graphics.DrawLine(dotpen, x1 + alinex, y1 + aliney, x2 + alinex, y2 + aliney)
     End Sub
@@ -54,7 +46,6 @@ Public Module Printing
     ' A filled box when fill is not 0, in PFillColor; corners rounded by the radius corner.
     Public Sub PrintRectangle(ByVal e As PrintPageEventArgs, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, ByVal fill As Integer, ByVal corner As Single)
         Dim box As New Drawing2D.GraphicsPath
-        PageUnits(e)
         x = x + alinex
         y = y + aliney
         If corner > 0 Then

@@ -13,13 +13,15 @@ Module Sample
         Return folder
     End Function
 
-    ' The start as a user makes it, past this tax year's first-start message.
+    ' The start as a user makes it, on the program's own main form, past this tax year's first-start
+    ' message.
     Public Function Start() As mainform
         CopyData()
         loaddate()
         TaxYearSet()
         LOADpartFile("A.Pbr", partarayENDI, 448)
-        Dim form As New mainform
+        xmlToInv.My.MyProject.Forms.mainform = Nothing
+        Dim form As mainform = xmlToInv.My.MyProject.Forms.mainform
         form.resetsalesFile("A.Pbr", FILENAME + taxyear + ".Pbs", 0, 0, saleLn)
         form.Show()
         Return form

@@ -55,7 +55,7 @@ Public Class StartTests
         form.devdockCh.Checked = True
         form.Close()
         tagCompany = 0
-        form = New mainform
+        form = xmlToInv.My.MyProject.Forms.mainform
         form.Show()
         Assert.True(form.OptCk3.Checked)
         Assert.False(form.OptCk1.Checked)
