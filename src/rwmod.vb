@@ -125,7 +125,7 @@ L0:     FileClose(fnum)
 
     ' A line with a stock record takes its quantity off that record and adds it, its cost and its
     ' sale with and without tax to that month of the sales file of the date's tax year. A quote or
-    ' a job card moves neither. direction is 1 for a sale and -1 to take one back.
+    ' a job card moves neither. direction is 1 for a sale.
     Public Sub AdjustStockAndSales(ByVal direction As Integer, ByVal line As ivline, ByVal stat As String, ByVal month As Integer, ByVal year As Integer, ByVal typ As Integer)
         Dim recnum As Integer = Val(line.recordNum0)
         Dim qty As Double = Val(line.Qty0) * direction
