@@ -3,20 +3,23 @@
 ' Each test starts the program on its own copy of the sample data, as the README's start does.
 Module Sample
 
-    Public Function CopyData() As String
+    Public Sub CopyData()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "xmlToInv-" & Guid.NewGuid().ToString("N"))
         My.Computer.FileSystem.CopyDirectory(IO.Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "..", "..", "..", "..", "data"), folder)
         ChDir(folder)
-        tagCompany = 0
-        custendi = 0
         LoadNetPath("Northwind")
-        Return folder
-    End Function
+    End Sub
 
-    ' The start as a user makes it, on the program's own main form, past this tax year's first-start
-    ' message.
     Public Function Start() As mainform
         CopyData()
+        Return StartHere()
+    End Function
+
+    ' The start as a user makes it on the data already copied, on the program's own main form, past
+    ' this tax year's first-start message.
+    Public Function StartHere() As mainform
+        tagCompany = 0
+        custendi = 0
         loaddate()
         TaxYearSet()
         LOADpartFile("A.Pbr", partarayENDI, 448)

@@ -16,9 +16,7 @@ Public Class StartTests
     Public Sub StartMakesTheMissingOrderFolder()
         CopyData()
         IO.Directory.Delete("Northwind/XML-In", True)
-        Dim form As New mainform
-        form.resetsalesFile("A.Pbr", "A" + taxyearof(Now.Month, Now.Year) + ".Pbs", 0, 0, saleLn)
-        form.Show()
+        Dim form As mainform = StartHere()
         Assert.True(IO.Directory.Exists("Northwind/XML-In"))
         Assert.Equal(0, form.FileListBox.Items.Count)
         form.Close()
@@ -54,9 +52,7 @@ Public Class StartTests
         form.KillCk.Checked = True
         form.devdockCh.Checked = True
         form.Close()
-        tagCompany = 0
-        form = xmlToInv.My.MyProject.Forms.mainform
-        form.Show()
+        form = StartHere()
         Assert.True(form.OptCk3.Checked)
         Assert.False(form.OptCk1.Checked)
         Assert.Equal("B", form.prefixBox.Text)
