@@ -3,6 +3,8 @@ Public Class viewform
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents PrintPreviewControl1 As New PrintPreviewControl
+    ' The preview takes over PrintDoc1's controller and does not give it back, so it is kept here.
+    Private printerBefore As PrintController
 
     Public Sub New()
         Text = "View Order"
@@ -14,8 +16,11 @@ Public Class viewform
 
     Private Sub viewform_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
         If Visible Then
+            printerBefore = mainform.PrintDoc1.PrintController
             PrintPreviewControl1.Document = mainform.PrintDoc1
             PrintPreviewControl1.InvalidatePreview()
+        Else
+            mainform.PrintDoc1.PrintController = printerBefore
         End If
     End Sub
 

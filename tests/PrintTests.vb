@@ -45,6 +45,7 @@ Public Class PrintTests
     <Fact>
     Public Sub ViewOrderPreviewsTheOneSelected()
         Dim form As mainform = Start()
+        Dim printer As PageCollector = Printing(form)
         Dim pages, ticks As Integer
         AddHandler form.PrintDoc1.PrintPage, Sub() pages += 1
         Dim closer As New Timer With {.Interval = 200}
@@ -60,6 +61,9 @@ Public Class PrintTests
         closer.Stop()
         Assert.Equal(1, pages)
         Assert.Equal(8, viewtype)
+        ' Once the preview closes, Print Selected reaches the printer again.
+        form.PrintBut.PerformClick()
+        Assert.Equal(1, printer.Pages.Count)
         form.Close()
     End Sub
 
