@@ -252,9 +252,10 @@ Partial Public Class mainform
             ' "po_123.xml" (10 chars) gives Mid(..., 1, 6) = "po_123", which BCaseF then adjusts.
             xmlName = BCaseF(Mid(filepath, 1, Len(filepath) - 4))  'get the po name and capitalize only the first letter
             ' Reset before each read so that if ReadAllText fails under Resume Next, textstr holds
-            ' " " and not the previous file's text.
+            ' " " and not the previous file's text, and the file is passed over with a message.
             textstr = " "
             textstr = My.Computer.FileSystem.ReadAllText(NetPath + filefolder + filepath)
+            If textstr = " " Then MsgBox(filepath & " could not be Read", vbCritical) : Continue For
 
             ' The prefix test ignores case through UCase. Names starting "PO_" go to getxml, and
             ' every other name goes to getWebXml.

@@ -93,12 +93,13 @@ Partial Public Class mainform
                 If Rnum3 > custendi Then custnum = CInt(Val(InputBox("Customer Account Not found for [ " & Mid(locationcode & "    ", 1, 4) & " ] " & vbCr & Trim(IvTopRec0.name0) & vbCr & Trim(IvTopRec0.add0) & vbCr & Trim(IvTopRec0.city0), "Enter the BizzWizz Account Number OR 1/Cancel as per order", "1"))) Else Exit Do
                 If custnum <= 1 Then Exit Do
                 Loadcust("Anamedata.bw3", custendi, custln)
-                ' The customer list is reloaded before this check. A mismatch asks again rather
-                ' than invoicing the wrong branch.
+                ' The customer list is reloaded before this check. An account past the last one, or
+                ' a mismatch, asks again rather than invoicing the wrong branch.
+                If custnum > custendi Then Continue Do
                 If Val(Mid(custaray0(custnum).code0 & "   ", 1, 4)) <> Val(Mid(locationcode & "    ", 1, 4)) Then MsgBox("The Branch Number in the Code field dose not match." & vbCr & "BW " & Mid(custaray0(custnum).code0 & "   ", 1, 4) & " / Order " & Mid(locationcode & "    ", 1, 4)) Else Exit Do
             Loop
             ' Cancel (0) is forced to account 1, which takes on the order's branch code.
-            If custnum <= 1 Then custaray0(custnum).code0 = Mid(locationcode & "    ", 1, 4) : custnum = 1
+            If custnum <= 1 Then custnum = 1 : custaray0(custnum).code0 = Mid(locationcode & "    ", 1, 4)
             '------------------------------------------------------------------custstart
             IvTopRec0.code0 = custaray0(custnum).code0
             IvTopRec0.Actnum0 = custnum.ToString & " "

@@ -9,6 +9,7 @@ Partial Public Class mainform
     Sub xml3(ByRef fileorderno As String)
         ' This holds a double quote, used to wrap attribute values.
         Dim xmlversion As String = Chr(34)
+        Dim tries As Integer
         ' Clipboard and folder errors are ignored so they cannot stop the file being written.
         ' CreateDirectory does nothing when the folder already exists.
         On Error Resume Next
@@ -28,10 +29,10 @@ Partial Public Class mainform
         Dim shopcity As String
         Dim shopstate As String
         Dim shoppostcode As String
-        shopaddress = Trim(xmlclean(HEAD0(3).textdata0))
+        ' The leading space keeps the splits below valid for an empty or one-word address.
+        shopaddress = " " & Trim(xmlclean(HEAD0(3).textdata0))
         ' The last word of the address is the postcode, the word before it the state, and the rest
-        ' the city. "1 Main St Perth WA 6000" gives "6000", "WA" and "1 Main St Perth". With no
-        ' space in the address, Substring raises an error and control goes to L0.
+        ' the city. "1 Main St Perth WA 6000" gives "6000", "WA" and "1 Main St Perth".
         shoppostcode = Trim(shopaddress.Substring(shopaddress.LastIndexOf(" ")))
         shopstate = " "
         shopcity = " "
@@ -55,8 +56,10 @@ Partial Public Class mainform
         End If
         Dim sellcode As String
         sellcode = "0"
-        If InStr(wordsin, "M") > 0 And InStr(wordsin, "F") > 0 Then
-            sellcode = xmlnumber(wordsin.Substring(wordsin.LastIndexOf("F"), wordsin.LastIndexOf("M")))
+        ' The sell code is the number between the last "F" and a last "M" after it, so "F 45 M"
+        ' gives "45".
+        If wordsin.LastIndexOf("M") > wordsin.LastIndexOf("F") And InStr(wordsin, "F") > 0 Then
+            sellcode = xmlnumber(wordsin.Substring(wordsin.LastIndexOf("F"), wordsin.LastIndexOf("M") - wordsin.LastIndexOf("F")))
         End If
         Dim custpo As String
         custpo = xmlnumber(Trim(HEAD0(5).textdata0))
@@ -220,9 +223,10 @@ Partial Public Class mainform
 L0:
 
         ' Error 70 means the file is locked by another process. The empty loop only burns time,
-        ' and Resume re-runs the statement that failed, so this repeats for as long as the lock
-        ' persists.
-        If Err.Number = 70 Then
+        ' and Resume re-runs the statement that failed, up to 1000 times before the failure is
+        ' shown.
+        If Err.Number = 70 And tries < 1000 Then
+            tries = tries + 1
             Dim i As Integer
             For i = 1 To 1000000
             Next

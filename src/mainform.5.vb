@@ -109,7 +109,9 @@ Partial Public Class mainform
             rwmod.Loadcust("Anamedata.bw3", custendi, custln)
             ' The customer list is reloaded before the check. The first four characters of the
             ' account code and of the order number must match as numbers. If they do not, the
-            ' whole search runs again, including the email scan.
+            ' whole search runs again, including the email scan, as it does for an account past
+            ' the last one.
+            If custptr > custendi Then Continue While
             If Val(Mid(custaray0(custptr).code0 & "   ", 1, 4)) = Val(Mid(Ordnum & "    ", 1, 4)) Then Exit While
             MsgBox("The Branch Number in the Code field dose not match." & vbCr &
              "BW " & Mid(custaray0(custptr).code0 & "   ", 1, 4) &
@@ -118,8 +120,8 @@ Partial Public Class mainform
 
         ' Accounts 0 and 1 both end as account 1, with default terms set below.
         If custptr <= 1 Then
-            custaray0(custptr).code0 = Mid(Ordnum & "    ", 1, 4)
             custptr = 1
+            custaray0(custptr).code0 = Mid(Ordnum & "    ", 1, 4)
         End If
         IvTopRec0.code0 = custaray0(custptr).code0
         IvTopRec0.Actnum0 = custptr.ToString & " "

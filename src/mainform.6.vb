@@ -42,7 +42,9 @@ Partial Public Class mainform
             ' it with line text.
             If Rub = "Pick Slip" Or Rub = "Delivery Docket" Then
                 T = 130 : L = 485
-                PrintImage(e, C1BarCode1.GetImage(System.Drawing.Imaging.ImageFormat.Bmp), L, T, 280, 60)
+                Dim barcode As Image = C1BarCode1.GetImage(System.Drawing.Imaging.ImageFormat.Bmp)
+                PrintImage(e, barcode, L, T, 280, 60)
+                barcode.Dispose()
             End If
         End If
         PrintText(e, "Purchase Order", 500, 204, True)

@@ -368,9 +368,10 @@ Dim FilenameRub As String
         xmlName = BCaseF(Mid(FilenameRub, 1, Len(FilenameRub) - 4))
         textstr = " "
         ' The path is plain concatenation, so NetPath and filefolder must already end with a
-        ' separator. If the read fails, the error is skipped and textstr keeps the single space
-        ' set above.
+        ' separator. If the read fails, textstr keeps the single space set above, and the file is
+        ' not previewed.
         textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & FilenameRub)
+        If textstr = " " Then MsgBox(FilenameRub & " could not be Read", vbCritical) : Continue For
         ' Invoice counters and totals are reset for each file, so nothing carries over from the
         ' previous preview.
         Pre = " "

@@ -313,7 +313,7 @@ L0:     MsgBox(" Error in Letter Head " & Str(Err.Number) & Err.Description)
     ''' Extracts the trimmed text between str1 and the next str2, searching from position xs. xs is
     ''' a cursor passed ByRef. On success it moves past str2, so repeated calls walk through
     ''' successive matches. If str1 is not found, it returns "" and leaves xs at 0, which ends the
-    ''' callers' Do While v &lt;&gt; 0 loops. If str2 is missing, it returns "" and resets xs to 1.
+    ''' callers' Do While v &lt;&gt; 0 loops. If str2 is missing, it does the same.
     ''' Example: "&lt;a&gt;x&lt;/a&gt;" with "&lt;a&gt;" and "&lt;/a&gt;" gives "x" and leaves xs at
     ''' 9.
     ''' </summary>
@@ -335,7 +335,7 @@ L0:     MsgBox(" Error in Letter Head " & Str(Err.Number) & Err.Description)
         ixr = InStr(xs, mainstr, str2)
         If ixr < xs Then
             xbj = ""
-            xs = 1
+            xs = 0
             Return Trim(xbj)
         End If
         xbj = Mid(mainstr, xs, ixr - xs)
@@ -367,9 +367,10 @@ L0:     MsgBox(" Error in Letter Head " & Str(Err.Number) & Err.Description)
             Pre = " "
             InvNumber = 0
             ' Reset before reading so that, under Resume Next, a failed read does not print the
-            ' previous file's text.
+            ' previous file's text, nor a blank page: the file is passed over with a message.
             textstr = " "
             textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & filnam)
+            If textstr = " " Then MsgBox(filnam & " could not be Read", vbCritical) : Continue For
             J = 0
             alinex = Val(CompSetup0.LEFTaline0) * 3.78
             aliney = Val(CompSetup0.TOPaline0) * 3.78

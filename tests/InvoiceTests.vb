@@ -68,6 +68,15 @@ Public Class InvoiceTests
     End Sub
 
     <Fact>
+    Public Sub AcknowledgementIsWrittenWithALongLetterheadPhoneLine()
+        Dim form As mainform = Start()
+        HEAD0(4).textdata0 = "Tel 08 9430 0000 Fax 08 9430 0001 Mob 0400 123 456"
+        Within(30, AddressOf Pick(form, "PO_4021778812.xml").makeBut.PerformClick)
+        Assert.True(IO.File.Exists("Northwind/XML/ORA-A1.XML"))
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub WebOrderBecomesAnInvoiceAndIsDeleted()
         Dim form As mainform = Start()
         Dim order As String = "Northwind/XML-In/Web_W10045.xml"
@@ -76,6 +85,7 @@ Public Class InvoiceTests
         Pick(form, "Web_W10045.xml").makeBut.PerformClick()
         Dim top As IvTop = Header("A", 1)
         Assert.Equal("1", Trim(top.Actnum0))
+        Assert.Equal("1004", Trim(top.code0))
         Assert.Equal("Jo", Trim(top.first0))
         Assert.Equal("Citizen", Trim(top.name0))
         Assert.Equal("20261214", top.crdate0)

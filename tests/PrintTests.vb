@@ -99,6 +99,20 @@ Public Class PrintTests
         form.Close()
     End Sub
 
+    <Fact>
+    Public Sub AnUnclosedAddressValueEndsTheInvoiceAndItsPrint()
+        Dim form As mainform = Start()
+        Dim printer As PageCollector = Printing(form)
+        Dim order As String = "Northwind/XML-In/PO_4021778812.xml"
+        IO.File.WriteAllText(order, IO.File.ReadAllText(order).Replace("1001</additionalPartyIdentificationValue>", "1001</additionalPartyIdentificationvalue>"))
+        form.pntCk.Checked = True
+        form.FileListBox.SetSelected(0, True)
+        Within(30, AddressOf form.makeBut.PerformClick)
+        Assert.True(IO.File.Exists("Northwind/XML-In/Po_4021778812-A1.xml"))
+        Assert.Equal(1, printer.Pages.Count)
+        form.Close()
+    End Sub
+
     Private Shared Function Page(ByVal sheet As Bitmap) As PrintPageEventArgs
         Graphics.FromImage(sheet).Clear(Color.White)
         Return New PrintPageEventArgs(Graphics.FromImage(sheet), New Rectangle(0, 0, 827, 400), New Rectangle(0, 0, 827, 400), Nothing)

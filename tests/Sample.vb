@@ -30,6 +30,19 @@ Module Sample
         Return form
     End Function
 
+    ' Runs a job on this thread, and fails it when it has not ended within the seconds given.
+    Public Sub Within(ByVal seconds As Integer, ByVal job As Action)
+        Dim runner As Threading.Thread = Threading.Thread.CurrentThread
+        Using watch As New Threading.Timer(Sub() runner.Abort(), Nothing, seconds * 1000, Threading.Timeout.Infinite)
+            Try
+                job()
+            Catch ex As Threading.ThreadAbortException
+                Threading.Thread.ResetAbort()
+                Assert.Fail("The job did not end")
+            End Try
+        End Using
+    End Sub
+
     Public Sub Leave(ByVal box As Control)
         GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
     End Sub
