@@ -21,7 +21,9 @@ Namespace Global.C1.Win.C1BarCode
             writer.Options.Margin = 2
             writer.Options.PureBarcode = Not ShowText
             Dim stream As New System.IO.MemoryStream
-            writer.Write(Text).Save(stream, format)
+            Using bars As System.Drawing.Bitmap = writer.Write(Text)
+                bars.Save(stream, format)
+            End Using
             Return System.Drawing.Image.FromStream(stream)
         End Function
 
