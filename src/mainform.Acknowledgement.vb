@@ -6,9 +6,9 @@ Imports System.IO
 Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 
-    Sub xml3(ByRef fileorderno As String)
+    Sub writeAcknowledgement(ByRef fileorderno As String)
         ' This holds a double quote, used to wrap attribute values.
-        Dim xmlversion As String = Chr(34)
+        Dim quote As String = Chr(34)
         Dim tries As Integer
         ' Clipboard and folder errors are ignored so they cannot stop the file being written.
         ' CreateDirectory does nothing when the folder already exists.
@@ -70,13 +70,13 @@ Partial Public Class mainform
         Dim sellname As String
         ' Padding with 13 spaces keeps both Substring calls valid on short input. The first 13
         ' characters are the sender GLN and the rest is the name, e.g. "1234567890123SHOP" gives
-        ' gln3 "1234567890123" and sellname "SHOP".
+        ' sendergln "1234567890123" and sellname "SHOP".
         sellname = Trim((wordsin & Space(13)).Substring(13))
-        Dim gln3 As String
-        gln3 = xmlnumber((wordsin & Space(13)).Substring(0, 13))
+        Dim sendergln As String
+        sendergln = xmlnumber((wordsin & Space(13)).Substring(0, 13))
 
         Dim orderdate As String
-        Dim EANSSCC As String
+        Dim receivergln As String
 
 
         ' crdate0 is read as four year, two month and two day characters, and time0 as
@@ -85,7 +85,7 @@ Partial Public Class mainform
         orderdate = Mid(IvTopRec0.crdate0, 1, 4) + "-" + Mid(IvTopRec0.crdate0, 5, 2) + "-" + Mid(IvTopRec0.crdate0, 7, 2) + "T" + IvTopRec0.time0 + ":00.000+08:00"
         ' This fixed identifier is the Receiver and the content owner of every acknowledged id
         ' below.
-        EANSSCC = "9377778020419"
+        receivergln = "9377778020419"
 
 
         Dim customerpo As String
@@ -106,17 +106,17 @@ Partial Public Class mainform
         ' the file is locked, the handler retries this line.
         sw3 = New StreamWriter(orderfilename)
 
-        sw3.Write("<?xml version=" & xmlversion & "1.0" & xmlversion & " encoding=" & xmlversion & "UTF-8" & xmlversion & "?> " & vbCrLf)
-        sw3.Write("<sh:StandardBusinessDocument xmlns:sh=" & xmlversion & "http://www.unece.org/cefact/namespaces/StandardBusinessDocumentHeader" & xmlversion & " xmlns:eanucc=" & xmlversion & "urn:ean.ucc:2" & xmlversion & " xmlns:xsi=" & xmlversion & "http://www.w3.org/2001/XMLSchema-instance" & xmlversion & " xsi:schemaLocation=" & xmlversion & "http://www.unece.org/cefact/namespaces/StandardBusinessDocumentHeader ..\Schemas\sbdh\StandardBusinessDocumentHeader.xsd urn:ean.ucc:2 ..\Schemas\ApplicationReceiptAcknowledgementProxy.xsd" & xmlversion & "> " & vbCrLf)
+        sw3.Write("<?xml version=" & quote & "1.0" & quote & " encoding=" & quote & "UTF-8" & quote & "?> " & vbCrLf)
+        sw3.Write("<sh:StandardBusinessDocument xmlns:sh=" & quote & "http://www.unece.org/cefact/namespaces/StandardBusinessDocumentHeader" & quote & " xmlns:eanucc=" & quote & "urn:ean.ucc:2" & quote & " xmlns:xsi=" & quote & "http://www.w3.org/2001/XMLSchema-instance" & quote & " xsi:schemaLocation=" & quote & "http://www.unece.org/cefact/namespaces/StandardBusinessDocumentHeader ..\Schemas\sbdh\StandardBusinessDocumentHeader.xsd urn:ean.ucc:2 ..\Schemas\ApplicationReceiptAcknowledgementProxy.xsd" & quote & "> " & vbCrLf)
 
         sw3.Write("<sh:StandardBusinessDocumentHeader>" & vbCrLf)
         sw3.Write("<sh:HeaderVersion>1.0</sh:HeaderVersion>" & vbCrLf)
         sw3.Write("<sh:Sender>" & vbCrLf)
-        sw3.Write("<sh:Identifier Authority=" & xmlversion & "EAN.UCC" & xmlversion & ">" & gln3 & "</sh:Identifier>" & vbCrLf)
+        sw3.Write("<sh:Identifier Authority=" & quote & "EAN.UCC" & quote & ">" & sendergln & "</sh:Identifier>" & vbCrLf)
         sw3.Write("</sh:Sender>" & vbCrLf)
 
         sw3.Write("<sh:Receiver>" & vbCrLf)
-        sw3.Write("<sh:Identifier Authority=" & xmlversion & "EAN.UCC" & xmlversion & ">" & EANSSCC & "</sh:Identifier>" & vbCrLf)
+        sw3.Write("<sh:Identifier Authority=" & quote & "EAN.UCC" & quote & ">" & receivergln & "</sh:Identifier>" & vbCrLf)
         sw3.Write("</sh:Receiver>" & vbCrLf)
 
         sw3.Write("<sh:DocumentIdentification>" & vbCrLf)
@@ -133,32 +133,32 @@ Partial Public Class mainform
         sw3.Write("<entityIdentification>" & vbCrLf)
         sw3.Write("<uniqueCreatorIdentification>" & "MSG-" + msgid & "</uniqueCreatorIdentification>" & vbCrLf)
         sw3.Write("<contentOwner>" & vbCrLf)
-        sw3.Write("<gln>" & gln3 & "</gln>" & vbCrLf)
+        sw3.Write("<gln>" & sendergln & "</gln>" & vbCrLf)
         sw3.Write("</contentOwner>" & vbCrLf)
         sw3.Write("</entityIdentification>" & vbCrLf)
         sw3.Write("<eanucc:transaction>" & vbCrLf)
         sw3.Write("<entityIdentification>" & vbCrLf)
         sw3.Write("<uniqueCreatorIdentification> TRA-" + msgid + "</uniqueCreatorIdentification>" & vbCrLf)
         sw3.Write("<contentOwner>" & vbCrLf)
-        sw3.Write("<gln>" & gln3 & "</gln>" & vbCrLf)
+        sw3.Write("<gln>" & sendergln & "</gln>" & vbCrLf)
         sw3.Write("</contentOwner>" & vbCrLf)
         sw3.Write("</entityIdentification>" & vbCrLf)
         sw3.Write("<command>" & vbCrLf)
         sw3.Write("<eanucc:documentCommand>" & vbCrLf)
 
-        sw3.Write("<documentCommandHeader type=" & xmlversion & "ADD" & xmlversion & ">" & vbCrLf)
+        sw3.Write("<documentCommandHeader type=" & quote & "ADD" & quote & ">" & vbCrLf)
         sw3.Write("<entityIdentification>" & vbCrLf)
 
         sw3.Write("<uniqueCreatorIdentification> CMD-" + msgid + "</uniqueCreatorIdentification>" & vbCrLf)
         sw3.Write("<contentOwner>" & vbCrLf)
-        sw3.Write("<gln>" & gln3 & "</gln>" & vbCrLf)
+        sw3.Write("<gln>" & sendergln & "</gln>" & vbCrLf)
 
         sw3.Write("</contentOwner>" & vbCrLf)
 
         sw3.Write("</entityIdentification>" & vbCrLf)
         sw3.Write("</documentCommandHeader>" & vbCrLf)
         sw3.Write("<documentCommandOperand>" & vbCrLf)
-        sw3.Write("<eanucc:applicationReceiptAcknowledgement creationDateTime=" & xmlversion & orderdate & xmlversion & " documentStatus=" & xmlversion & "ORIGINAL" & xmlversion & ">" & vbCrLf)
+        sw3.Write("<eanucc:applicationReceiptAcknowledgement creationDateTime=" & quote & orderdate & quote & " documentStatus=" & quote & "ORIGINAL" & quote & ">" & vbCrLf)
 
         sw3.Write("<contentVersion>" & vbCrLf)
         sw3.Write("<versionIdentification>2.0.2</versionIdentification>" & vbCrLf)
@@ -173,7 +173,7 @@ Partial Public Class mainform
         ' matches that id.
         sw3.Write("<uniqueCreatorIdentification>" & fileorderno & "</uniqueCreatorIdentification>" & vbCrLf)
         sw3.Write("<contentOwner>" & vbCrLf)
-        sw3.Write("<gln>" & EANSSCC & "</gln>" & vbCrLf)
+        sw3.Write("<gln>" & receivergln & "</gln>" & vbCrLf)
         sw3.Write("</contentOwner>" & vbCrLf)
         sw3.Write("</applicationReceiptAcknowledgementIdentification>" & vbCrLf)
 
@@ -188,7 +188,7 @@ Partial Public Class mainform
 
         sw3.Write("<uniqueCreatorIdentification>CMD-" & fileorderno & "</uniqueCreatorIdentification>" & vbCrLf)
         sw3.Write("<contentOwner>" & vbCrLf)
-        sw3.Write("<gln>" & EANSSCC & "</gln>" & vbCrLf)
+        sw3.Write("<gln>" & receivergln & "</gln>" & vbCrLf)
         sw3.Write("</contentOwner>" & vbCrLf)
         sw3.Write("</originalEntityIdentification>" & vbCrLf)
 
@@ -200,7 +200,7 @@ Partial Public Class mainform
         sw3.Write("<originalEntityIdentification>" & vbCrLf)
         sw3.Write("<uniqueCreatorIdentification>" & customerpo & "</uniqueCreatorIdentification>" & vbCrLf)
         sw3.Write("<contentOwner>" & vbCrLf)
-        sw3.Write("<gln>" & EANSSCC & "</gln>" & vbCrLf)
+        sw3.Write("<gln>" & receivergln & "</gln>" & vbCrLf)
         sw3.Write("</contentOwner>" & vbCrLf)
         sw3.Write("</originalEntityIdentification>" & vbCrLf)
 

@@ -261,7 +261,7 @@ Partial Public Class mainform
             My.Application.DoEvents()
             PrintDoc1.Print()
         End If
-        xml3(ordernum)
+        writeAcknowledgement(ordernum)
         If xmlUtilfil0.printord0 Then
             J = 0
             Printing.alinex = Val(CompSetup0.LEFTaline0) * 3.78
