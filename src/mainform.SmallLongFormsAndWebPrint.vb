@@ -402,12 +402,12 @@ Dim FilenameRub As String
 End Sub
     Public Sub printwebxml(ByVal e As Object)
 
-        Dim piece, rb, numpiece As String
-        Dim count, toppieces, temppieces, temprow As Integer
+        Dim piece, orderno, numpiece As String
+        Dim toppieces, temppieces, temprow As Integer
         Dim j As Integer
 
         piece = " "
-        rb = " "
+        orderno = " "
         numpiece = " "
 
         On Error GoTo ErrorHandler
@@ -418,7 +418,6 @@ End Sub
         PFontBold = True
         PFontItalic = True
 
-        count = 5
         j = 70
 
         PFontName = "times new roman"
@@ -440,14 +439,14 @@ End Sub
         j = j + 15
 
         toppieces = 1
-        rb = gettextf(toppieces, textstr, "<OrderNumber>", "</OrderNumber>")
+        orderno = gettextf(toppieces, textstr, "<OrderNumber>", "</OrderNumber>")
         Rub = gettextf(toppieces, textstr, "<InvoiceDay>", "</InvoiceDay>")
         Rub = Rub & "-" & gettextf(toppieces, textstr, "<InvoiceMonth>", "</InvoiceMonth>")
         Rub = Rub & "-" & gettextf(toppieces, textstr, "<InvoiceYear>", "</InvoiceYear>")
         Rub = Rub & "    " & gettextf(toppieces, textstr, "<Time>", "</Time>")
         PrintText(e, "Order Date : " & Rub, 10, j, True)
         toppieces = 1
-        PrintText(e, "ORDER No. " & rb, 300, j, True)
+        PrintText(e, "ORDER No. " & orderno, 300, j, True)
         j = j + 20
 
         PrintLine(e, 0, j, 765, j)

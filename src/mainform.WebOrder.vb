@@ -8,26 +8,22 @@ Partial Public Class mainform
 
     Public Sub getWebXml(ByRef filenam As String)
         Dim custptr As Integer
-        Dim name01 As String
         Dim custnum As Integer
         Dim email As String
         Dim x As Integer
-        Dim tname As String
-        Dim branchNum As String
+        Dim itemxml As String
+        Dim sku As String
         Dim Ordnum As String
-        Dim linptr As Integer
 
         Ordnum = " "
-        tname = " "
-        branchNum = " "
-        linptr = 0
+        itemxml = " "
+        sku = " "
         cleanInvTop(IvTopRec0)
         PForeColor = Color.Black
         IvTopRec0.spare10 = xmlName
         '//invoice number
         x = 1
-        name01 = gettextf(x, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
-        IvTopRec0.job0 = name01
+        IvTopRec0.job0 = gettextf(x, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
 
         x = 1
         Ordnum = gettextf(x, textstr, "<OrderNumber>", "</OrderNumber>")
@@ -181,40 +177,36 @@ Partial Public Class mainform
             While True
                 ' e is never reset, and items are looked up by consecutive number from 1. The
                 ' first missing number ends the list, so a gap drops every later item.
-                tname = gettextf(e, textstr, "<InvoiceItem number=""" & (x + 1).ToString & """", "</InvoiceItem")
-                If Trim(tname) > "" Then
+                itemxml = gettextf(e, textstr, "<InvoiceItem number=""" & (x + 1).ToString & """", "</InvoiceItem")
+                If Trim(itemxml) > "" Then
                     x += 1
                     c = 1
-                    Rub = gettextf(c, tname, "<ItemQty>", "</ItemQty>")
+                    Rub = gettextf(c, itemxml, "<ItemQty>", "</ItemQty>")
                     ivlist0(x).Qty0 = Format(Val(Rub), "0.##").PadRight(6)
                     c = 1
-                    branchNum = gettextf(c, tname, "<ItemSKU>", "</ItemSKU>")
-                    ivlist0(x).partnum0 = Trim(branchNum).PadRight(15)
-                    Rub = gettextf(c, tname, "<ItemName>", "</ItemName>")
+                    sku = gettextf(c, itemxml, "<ItemSKU>", "</ItemSKU>")
+                    ivlist0(x).partnum0 = Trim(sku).PadRight(15)
+                    Rub = gettextf(c, itemxml, "<ItemName>", "</ItemName>")
                     ivlist0(x).partname0 = Trim(Rub).PadRight(45)
                     '//cost
                     c = 1
-                    Rub = gettextf(c, tname, "<ItemPriceExclGST>", "</ItemPriceExclGST>")
+                    Rub = gettextf(c, itemxml, "<ItemPriceExclGST>", "</ItemPriceExclGST>")
                     c = 1
-                    tot = Val(gettextf(c, tname, "<ItemQty>", "</ItemQty>"))
+                    tot = Val(gettextf(c, itemxml, "<ItemQty>", "</ItemQty>"))
                     ' A zero or missing quantity counts as 1, so the division cannot be by zero.
                     If tot = 0 Then tot = 1
-                    Dim valprice As Double
                     ' The price is treated as the line total excluding GST. For example, a price
                     ' of 30 with quantity 3 gives a cost of 10.
-                    valprice = Val(Rub) / tot
-                    Rub = valprice.ToString
+                    Rub = (Val(Rub) / tot).ToString
                     ivlist0(x).cost0 = Trim(Rub).PadRight(10)
-                    linptr = 0
                     ' If no stock item matches, the SKU and name from the file stay on the line
                     ' and no record number is set.
                     For d = 1 To partarayENDI '//find first part that matches the item code
-                        If UCase(Trim(part0(d).groupNam0)) = UCase(Trim(branchNum)) Then
+                        If UCase(Trim(part0(d).groupNam0)) = UCase(Trim(sku)) Then
                             ivlist0(x).partnum0 = part0(d).partnum0
                             ivlist0(x).partname0 = part0(d).partname0
                             ivlist0(x).recordNum0 = d.ToString.PadRight(5)
                             ivlist0(x).FileName0 = Trim(xmlUtilfil0.xmlstockfile0).PadRight(8)
-                            linptr = d
                             Exit For
                         End If
                     Next
