@@ -6,16 +6,14 @@ Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 
     Public Sub printxml(ByVal e As Object)
-        Dim shipaddr As String = " "
-        Dim shipaddr2 As String = " "
-        Dim shipaddr3 As String = " "
+        Dim section As String = " "
+        Dim orderno As String = " "
         On Error GoTo L0
 
 
         Printing.PForeColor = Color.Black
 
         PrintTopBox(e, "XML ORDER " & xmlName & " / INVOICE " & Pre & InvNumber.ToString, 0)
-        Dim leftm As Integer = 5
         Dim topm As Integer = 70
         Printing.PFontName = "times new roman"
         Printing.PFontUnderline = False
@@ -30,12 +28,9 @@ Partial Public Class mainform
         topm += 5
         Dim v As Integer
         Dim vt As Integer
-        vt = 1
-
-        shipaddr3 = gettextf(vt, textstr, "<sh:InstanceIdentifier>", "</sh:InstanceIdentifier>")
 
         v = InStr(textstr, "<orderIdentification>")
-        shipaddr2 = gettextf(v, textstr, "<uniqueCreatorIdentification>", "</uniqueCreatorIdentification>")
+        orderno = gettextf(v, textstr, "<uniqueCreatorIdentification>", "</uniqueCreatorIdentification>")
         v = InStr(textstr, "<sh:CreationDateAndTime>")
         If v > 0 Then
             ' 24 is the length of "<sh:CreationDateAndTime>". The 10 characters after the tag are
@@ -48,10 +43,10 @@ Partial Public Class mainform
         End If
         ' v still holds the creation tag's position, so the search starts there. If that tag was
         ' absent, v is 0 and gettextf restarts from 1.
-        shipaddr = gettextf(v, textstr, "<requestedDeliveryDate>", "</requestedDeliveryDate>")
-        If Trim(shipaddr) > "" Then
+        section = gettextf(v, textstr, "<requestedDeliveryDate>", "</requestedDeliveryDate>")
+        If Trim(section) > "" Then
             v = 1
-            Rub = gettextf(v, shipaddr, "<date>", "</date>")
+            Rub = gettextf(v, section, "<date>", "</date>")
             ' Reorders a "YYYY-MM-DD" date into DD-MM-YYYY.
             PrintText(e, "Delivery Date :   " & Mid(Rub, 9, 2) & "-" & Mid(Rub, 6, 2) & "-" & Mid(Rub, 1, 4), 550, 85, True)
         End If
@@ -59,21 +54,21 @@ Partial Public Class mainform
         ' ship-to is printed.
         Dim topb As Integer = topm
         v = 1
-        shipaddr = gettextf(v, textstr, "<billTo>", "</billTo>")
+        section = gettextf(v, textstr, "<billTo>", "</billTo>")
 
         v = 1
-        PrintText(e, "ORDER No. " & shipaddr2, 300, 85, True)
+        PrintText(e, "ORDER No. " & orderno, 300, 85, True)
 
-        If Trim(shipaddr) > "" Then
+        If Trim(section) > "" Then
             v = 1
-            Rub = gettextf(v, shipaddr, "<gln>", "</gln>")
+            Rub = gettextf(v, section, "<gln>", "</gln>")
             PrintText(e, "Bill To:   " & Rub, 10, topm, True)
             topm += 15
             v = 1
             ' Ends only when gettextf finds no further opening tag. That last pass prints an empty
             ' string and still moves down 15.
             Do While v <> 0
-                Rub = gettextf(v, shipaddr, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
+                Rub = gettextf(v, section, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
                 ' Only the &amp; entity is converted back. Any other XML escapes print as they
                 ' are.
                 Rub = Rub.Replace("&amp;", "&")
@@ -85,16 +80,16 @@ Partial Public Class mainform
         End If
         topm = topb
         v = 1
-        shipaddr = gettextf(v, textstr, "<shipTo>", "</shipTo>")
-        If Trim(shipaddr) > "" Then
+        section = gettextf(v, textstr, "<shipTo>", "</shipTo>")
+        If Trim(section) > "" Then
             v = 1
-            Rub = gettextf(v, shipaddr, "<gln>", "</gln>")
+            Rub = gettextf(v, section, "<gln>", "</gln>")
             PrintText(e, "Ship To :   " & Rub, 400, topm, True)
             topm += 15
             v = 1
             ' Same loop as bill-to. The final empty pass still adds 15 to topm.
             Do While v <> 0
-                Rub = gettextf(v, shipaddr, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
+                Rub = gettextf(v, section, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
                 Rub = Rub.Replace("&amp;", "&")
                 PrintText(e, Rub, 400, topm, True)
                 topm += 15
@@ -103,22 +98,22 @@ Partial Public Class mainform
 
         End If
         v = 1
-        shipaddr = gettextf(v, textstr, "<shipToNonCommercial>", "</shipToNonCommercial>")
-        If Trim(shipaddr) > "" Then
+        section = gettextf(v, textstr, "<shipToNonCommercial>", "</shipToNonCommercial>")
+        If Trim(section) > "" Then
             v = 1
-            Rub = gettextf(v, shipaddr, "<name>", "</name>")
+            Rub = gettextf(v, section, "<name>", "</name>")
             PrintText(e, "Special Ship To :   " & Rub, 400, topm, True)
             topm += 15
             v = 1
-            Rub = gettextf(v, shipaddr, "<streetAddressOne>", "</streetAddressOne>")
+            Rub = gettextf(v, section, "<streetAddressOne>", "</streetAddressOne>")
             PrintText(e, Rub, 400, topm, True)
             topm += 15
             v = 1
-            Rub = gettextf(v, shipaddr, "<city>", "</city>")
+            Rub = gettextf(v, section, "<city>", "</city>")
             PrintText(e, Rub, 400, topm, True)
             topm += 15
             v = 1
-            Rub = gettextf(v, shipaddr, "<postalCode>", "</postalCode>")
+            Rub = gettextf(v, section, "<postalCode>", "</postalCode>")
             PrintText(e, Rub, 400, topm, True)
             topm += 15
         End If
@@ -144,30 +139,30 @@ Partial Public Class mainform
         Do
             ' The tag is left without ">" so that an opening tag carrying attributes still
             ' matches. vt carries through textstr from item to item.
-            shipaddr = gettextf(vt, textstr, "<multiShipmentOrderLineItem", "</multiShipmentOrderLineItem")
-            If Trim(shipaddr) = "" Then
+            section = gettextf(vt, textstr, "<multiShipmentOrderLineItem", "</multiShipmentOrderLineItem")
+            If Trim(section) = "" Then
                 Exit Do
             End If
             v = 1
-            Rub = gettextf(v, shipaddr, "<value>", "</value>")
+            Rub = gettextf(v, section, "<value>", "</value>")
             PrintText(e, Rub, 10, topm, True)
             v = 1
-            Rub = gettextf(v, shipaddr, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
+            Rub = gettextf(v, section, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
             PrintText(e, Rub, 60, topm, True)
             ' v was not reset, so this call skips the second identifier. The next call reads the
             ' third, which prints at 120.
-            Rub = gettextf(v, shipaddr, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
-            Rub = gettextf(v, shipaddr, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
+            Rub = gettextf(v, section, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
+            Rub = gettextf(v, section, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
             PrintText(e, Rub, 120, topm, True)
             v = 1
-            Rub = gettextf(v, shipaddr, "<netPrice>", "</netPrice>")
+            Rub = gettextf(v, section, "<netPrice>", "</netPrice>")
             ' Reset because the search is now inside the extracted netPrice text, not inside
-            ' shipaddr.
+            ' section.
             v = 1
             Rub = gettextf(v, Rub, "<monetaryAmount>", "</monetaryAmount>")
             PrintText(e, Rub, 650, topm, False)
             v = 1
-            Rub = gettextf(v, shipaddr, "<netAmount>", "</netAmount>")
+            Rub = gettextf(v, section, "<netAmount>", "</netAmount>")
             v = 1
             Rub = gettextf(v, Rub, "<monetaryAmount>", "</monetaryAmount>")
             PrintText(e, Rub, 750, topm, False)
@@ -177,27 +172,27 @@ Partial Public Class mainform
         PrintLine(e, 0, topm, 765, topm)
         topm += 20
 
-        shipaddr = gettextf(v, textstr, "<totalMonetaryAmountOfOrder>", "</totalMonetaryAmountOfOrder>")
-        If Trim(shipaddr) > "" Then
+        section = gettextf(v, textstr, "<totalMonetaryAmountOfOrder>", "</totalMonetaryAmountOfOrder>")
+        If Trim(section) > "" Then
             v = 1
-            Rub = gettextf(v, shipaddr, "<monetaryAmount>", "</monetaryAmount>")
+            Rub = gettextf(v, section, "<monetaryAmount>", "</monetaryAmount>")
             PrintText(e, "Total = " & Format(Val(Rub), "c"), 750, topm, False)
         End If
 
-        shipaddr = gettextf(v, textstr, "<additionalOrderLineInstruction>", "</additionalOrderLineInstruction>")
-        If Trim(shipaddr) > "" Then
+        section = gettextf(v, textstr, "<additionalOrderLineInstruction>", "</additionalOrderLineInstruction>")
+        If Trim(section) > "" Then
             v = 1
             Do While v <> 0
-                Rub = gettextf(v, shipaddr, "<longText>", "</longText>")
+                Rub = gettextf(v, section, "<longText>", "</longText>")
                 PrintText(e, Rub, 10, topm, True)
                 topm = topm + 15
             Loop
         End If
-        shipaddr = gettextf(v, textstr, "<additionalOrderInstruction>", "</additionalOrderInstruction>")
-        If Trim(shipaddr) > "" Then
+        section = gettextf(v, textstr, "<additionalOrderInstruction>", "</additionalOrderInstruction>")
+        If Trim(section) > "" Then
             v = 1
             Do While v <> 0
-                Rub = gettextf(v, shipaddr, "<longText>", "</longText>")
+                Rub = gettextf(v, section, "<longText>", "</longText>")
                 PrintText(e, Rub, 10, topm, True)
                 topm = topm + 15
             Loop

@@ -10,12 +10,11 @@ Partial Public Class mainform
     ''' the customer record, optionally prints, then deletes or renames the order file.
     ''' </summary>
     Sub getxml(ByRef filenam As String)
-        Dim Hol, Dwell, locationcode, ordernum As String
-        Dim Rnum, Rnum1, Rnum2, tempnum, tempq, Rnum3, Rnum4, custnum As Integer
-        Hol = " "
+        Dim section, itemcode, locationcode, ordernum As String
+        Dim Rnum, Rnum1, Rnum2, tempq, Rnum3, custnum As Integer
+        section = " "
         locationcode = " "
         ordernum = " "
-        tempnum = 0
         cleanInvTop(IvTopRec0)
         Printing.PForeColor = Color.Black
         IvTopRec0.spare10 = xmlName
@@ -30,27 +29,27 @@ Partial Public Class mainform
         IvTopRec0.IMonth0 = datemonth0
         IvTopRec0.IYear0 = dateyear0
         ' Continues from the position left after the location code search.
-        Hol = gettextf(Rnum, textstr, "<requestedDeliveryDate>", "</requestedDeliveryDate>")
-        If Trim(Hol) > "" Then
+        section = gettextf(Rnum, textstr, "<requestedDeliveryDate>", "</requestedDeliveryDate>")
+        If Trim(section) > "" Then
             Rnum = 1
-            Rub = gettextf(Rnum, Hol, "<date>", "</date>")
+            Rub = gettextf(Rnum, section, "<date>", "</date>")
             ' Reorders YYYY-MM-DD into DD-MM-YYYY.
             IvTopRec0.job0 = Mid(Rub, 9, 2) & "-" & Mid(Rub, 6, 2) & "-" & Mid(Rub, 1, 4)
         End If '-----------------------------------------------------------------------------------------------------------------------
         Rnum = 1
 
-        Hol = gettextf(Rnum, textstr, "<billTo>", "</billTo>")
+        section = gettextf(Rnum, textstr, "<billTo>", "</billTo>")
         Rnum = 1
-        If Trim(Hol) > "" Then
+        If Trim(section) > "" Then
             Rnum = 1
-            Rub = gettextf(Rnum, Hol, "<gln>", "</gln>")
+            Rub = gettextf(Rnum, section, "<gln>", "</gln>")
             IvTopRec0.MOB0 = Rub
             Rnum = 1
             Rnum2 = 0
             While Rnum <> 0
                 ' gettextf advances Rnum and the loop ends when it returns 0. Occurrence 2 is the
                 ' name, 3 the address, 4 phone, 5 fax, and 1 is ignored.
-                Rub = gettextf(Rnum, Hol, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
+                Rub = gettextf(Rnum, section, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
                 Rub = Rub.Replace("&amp;", "&")
                 Rnum2 = Rnum2 + 1
                 If Rnum2 = 2 Then IvTopRec0.name0 = Rub
@@ -80,9 +79,7 @@ Partial Public Class mainform
 
 
             Do
-                Rnum3 = 0
-                Rnum4 = custendi
-                For Rnum3 = 2 To Rnum4
+                For Rnum3 = 2 To custendi
                     ' Matches on the first four characters read as numbers, so leading zeros or
                     ' trailing text are ignored. The search starts at 2 because account 1 is the
                     ' fallback.
@@ -159,27 +156,27 @@ Partial Public Class mainform
         Do '------------------------------------------------------------------------------------------------------------------------------------------------------------------start of items
             ' Closing tags omit ">" so the opening tag can carry attributes. Rnum1 carries the
             ' search on to the next item.
-            Hol = gettextf(Rnum1, textstr, "<multiShipmentOrderLineItem", "</multiShipmentOrderLineItem")
-            If Trim(Hol) > "" Then
+            section = gettextf(Rnum1, textstr, "<multiShipmentOrderLineItem", "</multiShipmentOrderLineItem")
+            If Trim(section) > "" Then
                 Rnum2 = Rnum2 + 1
                 Rnum = 1
-                Rub = gettextf(Rnum, Hol, "<value>", "</value>")
+                Rub = gettextf(Rnum, section, "<value>", "</value>")
                 ivlist0(Rnum2).Qty0 = Format(Val(Rub), "0.##").PadRight(6)
                 Rnum = 1
-                Dwell = gettextf(Rnum, Hol, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
+                itemcode = gettextf(Rnum, section, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
                 ' The second call reuses Rnum and so reads the next identification value. If the
                 ' first is not numeric, the first 7 characters of the second become the catalogue
                 ' key.
-                Rub = gettextf(Rnum, Hol, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
+                Rub = gettextf(Rnum, section, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>")
                 ' Keeps the order's own code when no catalogue item matches.
-                ivlist0(Rnum2).partnum0 = Trim(Dwell).PadRight(15)
-                If Val(Dwell) = 0 Then Dwell = Mid(Rub, 1, 7)
+                ivlist0(Rnum2).partnum0 = Trim(itemcode).PadRight(15)
+                If Val(itemcode) = 0 Then itemcode = Mid(Rub, 1, 7)
                 tempq = 0
 
 
 
                 For Rnum3 = 1 To partarayENDI
-                    If UCase(Trim(part0(Rnum3).catalogNum0)) = UCase(Trim(Dwell)) Then
+                    If UCase(Trim(part0(Rnum3).catalogNum0)) = UCase(Trim(itemcode)) Then
                         ivlist0(Rnum2).partnum0 = part0(Rnum3).partnum0
                         ivlist0(Rnum2).partname0 = part0(Rnum3).partname0
                         ivlist0(Rnum2).recordNum0 = Rnum3.ToString.PadRight(5)
@@ -189,7 +186,7 @@ Partial Public Class mainform
                 Next
 
                 Rnum = 1
-                Rub = gettextf(Rnum, Hol, "<netPrice>", "</netPrice>")
+                Rub = gettextf(Rnum, section, "<netPrice>", "</netPrice>")
                 Rnum = 1
                 Rub = gettextf(Rnum, Rub, "<monetaryAmount>", "</monetaryAmount>")
                 If tempq <> 0 Then
@@ -204,7 +201,7 @@ Partial Public Class mainform
                 End If
                 Rnum = 1
 
-                Rub = gettextf(Rnum, Hol, "<netAmount>", "</netAmount>")
+                Rub = gettextf(Rnum, section, "<netAmount>", "</netAmount>")
                 Rnum = 1
                 Rub = gettextf(Rnum, Rub, "<monetaryAmount>", "</monetaryAmount>")
                 tax = Val(AllSetup0.taxdefault0)
@@ -220,24 +217,24 @@ Partial Public Class mainform
             ' crdate0 is yyyymmdd, so characters 5-6 are the month and 1-4 the year.
             AdjustStockAndSales(1, ivlist0(Rnum2), IvTopRec0.Stat0, Val(Mid(Trim(IvTopRec0.crdate0), 5, 2)), Val(Mid(Trim(IvTopRec0.crdate0), 1, 4)), 0)
         Next
-        Hol = gettextf(Rnum, textstr, "<totalMonetaryAmountOfOrder>", "</totalMonetaryAmountOfOrder>")
-        If Trim(Hol) > "" Then
+        section = gettextf(Rnum, textstr, "<totalMonetaryAmountOfOrder>", "</totalMonetaryAmountOfOrder>")
+        If Trim(section) > "" Then
             Rnum = 1
-            Rub = gettextf(Rnum, Hol, "<monetaryAmount>", "</monetaryAmount>")
+            Rub = gettextf(Rnum, section, "<monetaryAmount>", "</monetaryAmount>")
         End If
-        Hol = gettextf(Rnum, textstr, "<additionalOrderLineInstruction>", "</additionalOrderLineInstruction>")
-        If Trim(Hol) > "" Then
+        section = gettextf(Rnum, textstr, "<additionalOrderLineInstruction>", "</additionalOrderLineInstruction>")
+        If Trim(section) > "" Then
             Rnum = 1
             While Rnum <> 0
-                Rub = gettextf(Rnum, Hol, "<longText>", "</longText>")
+                Rub = gettextf(Rnum, section, "<longText>", "</longText>")
             End While
         End If
 
-        Hol = gettextf(Rnum, textstr, "<additionalOrderInstruction>", "</additionalOrderInstruction>")
-        If Trim(Hol) > "" Then
+        section = gettextf(Rnum, textstr, "<additionalOrderInstruction>", "</additionalOrderInstruction>")
+        If Trim(section) > "" Then
             Rnum = 1
             While Rnum <> 0
-                Rub = gettextf(Rnum, Hol, "<longText>", "</longText>")
+                Rub = gettextf(Rnum, section, "<longText>", "</longText>")
             End While
         End If
 
