@@ -93,7 +93,6 @@ Partial Public Class mainform
     Public Sub PrintSTDformBoxs(ByVal e As Object, ByVal ivname As String)
         Dim A As String
         Dim T As Integer
-        Dim L As Integer
         If Val(CompSetup0.blueBox0) = 1 Then
             PForeColor = Color.RoyalBlue
         End If
@@ -158,7 +157,6 @@ Partial Public Class mainform
         PDrawWidth = 0.4
         Call PrintLine(e, 15, 845 + 50, 15 + 430, 845 + 50)
         T = 845 + 10
-        L = 15
         ' The 430-wide box is split into three columns of 143 across its top 40.
         Call PrintLine(e, 15 + 143, T, 15 + 143, T + 40)
         Call PrintLine(e, 15 + 143 * 2, T, 15 + 143 * 2, T + 40)
@@ -304,7 +302,6 @@ Partial Public Class mainform
     Public Sub PrintcutformBoxs(ByVal e As Object, ByVal ivname As String)
         Dim A As String
         Dim T As Integer
-        Dim L As Integer
         If Val(CompSetup0.blueBox0) = 1 Then
             PForeColor = Color.RoyalBlue
         End If
@@ -355,7 +352,6 @@ Partial Public Class mainform
         PDrawWidth = 0.4
         Call PrintLine(e, 15, 810, 15 + 430, 810)
         T = 770
-        L = 15
         Call PrintLine(e, 158, T, 158, T + 40)
         Call PrintLine(e, 301, T, 301, T + 40)
         PDrawWidth = 0.8
@@ -479,8 +475,6 @@ L0:
     End Sub
     Public Sub PrintsmallformBoxs(ByVal e As Object, ByVal ivname As String)
         Dim A As String
-        Dim T As Integer
-        Dim L As Integer
         If Val(CompSetup0.blueBox0) = 1 Then
             PForeColor = Color.RoyalBlue
         End If
