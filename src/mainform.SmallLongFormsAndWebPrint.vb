@@ -343,7 +343,7 @@ Partial Public Class mainform
     End Function
 
 Private Sub viewBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles viewBut.Click
-Dim FilenameRub As String
+Dim filnam As String
     Dim selIndex As Integer
  ' Get name of selected file from File List Box.
     If FileListBox.SelectedIndex = -1 Or Trim(FileListBox.text) = "" Or FileListBox.SelectedIndices.Count > 1 Then
@@ -362,16 +362,16 @@ Dim FilenameRub As String
     On Error Resume Next
     For Each selIndex In FileListBox.SelectedIndices
 
-        FilenameRub = FileListBox.Items(selIndex).ToString()
+        filnam = FileListBox.Items(selIndex).ToString()
         ' This drops the last four characters, which assumes a four-character extension such as
         ' ".xml".
-        xmlName = BCaseF(Mid(FilenameRub, 1, Len(FilenameRub) - 4))
+        xmlName = BCaseF(Mid(filnam, 1, Len(filnam) - 4))
         textstr = " "
         ' The path is plain concatenation, so NetPath and filefolder must already end with a
         ' separator. If the read fails, textstr keeps the single space set above, and the file is
         ' not previewed.
-        textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & FilenameRub)
-        If textstr = " " Then MsgBox(FilenameRub & " could not be Read", vbCritical) : Continue For
+        textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & filnam)
+        If textstr = " " Then MsgBox(filnam & " could not be Read", vbCritical) : Continue For
         ' Invoice counters and totals are reset for each file, so nothing carries over from the
         ' previous preview.
         Pre = " "

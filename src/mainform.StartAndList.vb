@@ -212,13 +212,13 @@ Partial Public Class mainform
         Enabled = False
 
         Dim i As Integer
-        Dim filpath As String
+        Dim filnam As String
         ' A file that cannot be deleted is passed over and the loop goes on, so the form is still
         ' re-enabled below.
         On Error Resume Next
         For Each i In FileListBox.SelectedIndices
-            filpath = FileListBox.Items(i).ToString()
-            Kill(NetPath + filefolder + filpath)
+            filnam = FileListBox.Items(i).ToString()
+            Kill(NetPath + filefolder + filnam)
         Next
         Enabled = True
         loadnote.Visible = False
@@ -238,7 +238,7 @@ Partial Public Class mainform
         Cursor = Cursors.WaitCursor
         loadnote.Visible = True
         Enabled = False
-        Dim filepath As String
+        Dim filnam As String
         Dim i As Integer
 
 
@@ -247,22 +247,22 @@ Partial Public Class mainform
         On Error Resume Next
 
         For Each i In FileListBox.SelectedIndices
-            filepath = FileListBox.Items(i).ToString()
+            filnam = FileListBox.Items(i).ToString()
             ' Drops the last four characters, taken as the ".xml" extension. For example,
             ' "po_123.xml" (10 chars) gives Mid(..., 1, 6) = "po_123", which BCaseF then adjusts.
-            xmlName = BCaseF(Mid(filepath, 1, Len(filepath) - 4))  'get the po name and capitalize only the first letter
+            xmlName = BCaseF(Mid(filnam, 1, Len(filnam) - 4))  'get the po name and capitalize only the first letter
             ' Reset before each read so that if ReadAllText fails under Resume Next, textstr holds
             ' " " and not the previous file's text, and the file is passed over with a message.
             textstr = " "
-            textstr = My.Computer.FileSystem.ReadAllText(NetPath + filefolder + filepath)
-            If textstr = " " Then MsgBox(filepath & " could not be Read", vbCritical) : Continue For
+            textstr = My.Computer.FileSystem.ReadAllText(NetPath + filefolder + filnam)
+            If textstr = " " Then MsgBox(filnam & " could not be Read", vbCritical) : Continue For
 
             ' The prefix test ignores case through UCase. Names starting "PO_" go to getxml, and
             ' every other name goes to getWebXml.
             If UCase(Mid(xmlName, 1, 3)) = "PO_" Then
-                getxml(filepath)
+                getxml(filnam)
             Else
-                getWebXml(filepath)
+                getWebXml(filnam)
             End If
         Next
 
