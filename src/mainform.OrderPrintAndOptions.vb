@@ -207,7 +207,7 @@ L0:     MsgBox(" Error in document " & Str(Err.Number) & Err.Description)
         pageNum = 0
     End Sub
     Public Sub PrintTopBox(ByVal e As Object, ByVal captions As String, ByVal w As Integer)
-        Dim xb As String
+        Dim boxtext As String
         Printing.PDrawWidth = 0.5
         Printing.PForeColor = Color.Black
         Printing.PFillColor = Color.DarkGray
@@ -218,17 +218,17 @@ L0:     MsgBox(" Error in document " & Str(Err.Number) & Err.Description)
         Printing.PFontItalic = False
         Printing.PFontSize = 16
         Printing.PFontBold = True
-        Dim xds As Integer = Printing.TextWidth(e, captions)
+        Dim captionwidth As Integer = Printing.TextWidth(e, captions)
         ' Centres the caption on x = w + 390. Example: a caption 200 wide starts at w + 290.
-        Printing.PrintText(e, captions, w + 390 - (xds / 2), 18, True)
+        Printing.PrintText(e, captions, w + 390 - (captionwidth / 2), 18, True)
         Printing.PFontSize = 8
         Printing.PFontBold = False
-        xb = Trim(HEAD0(1).textdata0)
-        Printing.PrintText(e, xb, w + 35, 42, True)
-        xb = Format(Now, "Long Date")
-        Printing.PrintText(e, xb, w + 735, 42, False)
-        xb = "PAGE" & Str(pageNum)
-        Printing.PrintText(e, xb, w + 35, 11, True)
+        boxtext = Trim(HEAD0(1).textdata0)
+        Printing.PrintText(e, boxtext, w + 35, 42, True)
+        boxtext = Format(Now, "Long Date")
+        Printing.PrintText(e, boxtext, w + 735, 42, False)
+        boxtext = "PAGE" & Str(pageNum)
+        Printing.PrintText(e, boxtext, w + 35, 11, True)
     End Sub
 
     Public Sub PrintLetterhead(ByVal e As Object)
@@ -313,12 +313,11 @@ L0:     MsgBox(" Error in Letter Head " & Str(Err.Number) & Err.Description)
     ''' 9.
     ''' </summary>
     Public Function gettextf(ByRef xs As Integer, ByVal mainstr As String, ByVal str1 As String, ByVal str2 As String) As String
-        Dim ixr As Integer
-        Dim xbj As String
+        Dim closeat As Integer
+        Dim found As String
         If xs < 1 Then
             xs = 1
         End If
-        ixr = 1
 
         ' A cursor of zero or less was raised to 1 above, because InStr needs a start of at least
         ' 1.
@@ -327,16 +326,16 @@ L0:     MsgBox(" Error in Letter Head " & Str(Err.Number) & Err.Description)
             Return ""
         End If
         xs = xs + Len(str1)
-        ixr = InStr(xs, mainstr, str2)
-        If ixr < xs Then
-            xbj = ""
+        closeat = InStr(xs, mainstr, str2)
+        If closeat < xs Then
+            found = ""
             xs = 0
-            Return Trim(xbj)
+            Return Trim(found)
         End If
-        xbj = Mid(mainstr, xs, ixr - xs)
-        xs = ixr + Len(str2)
+        found = Mid(mainstr, xs, closeat - xs)
+        xs = closeat + Len(str2)
 
-        Return Trim(xbj)
+        Return Trim(found)
 
     End Function
     Private Sub PrintBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintBut.Click
